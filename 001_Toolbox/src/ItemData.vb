@@ -19,6 +19,8 @@ Public Class ItemData
         Else
             _name = name
             _tool = source
+            _args = ""
+            _help = ""
         End If
     End Sub
 

@@ -192,7 +192,7 @@ Public Class Mouse
                     ' excluded so the area past a selected line end keeps the IBeam.
                     If dchari >= .SelectionStart And dchari <=
                         (.SelectionStart + .SelectionLength - 1) _
-                    And .Text.Substring(dchari, 1) <> ControlChars.Lf Then
+                    AndAlso .Text.Substring(dchari, 1) <> ControlChars.Lf Then
                         .Cursor = Cursors.Arrow
                     Else
                         .Cursor = Cursors.IBeam
