@@ -13,9 +13,8 @@ Public Class ErrorReporting
 
         ' Find error window on parent form
         mdi = My.Forms.PadMdiFrame
-        ' Only the first MDI child is checked, so the frame needs at least one child; a Scratchpad
-        ' there receives the errors.
-        If mdi.MdiChildren(0).Text = "Scratchpad" Then
+        ' Only the first MDI child is checked; a Scratchpad there receives the errors.
+        If mdi.MdiChildren.Length > 0 AndAlso mdi.MdiChildren(0).Text = "Scratchpad" Then
             _err = CType(mdi.MdiChildren(0), frmPad)
         End If
 

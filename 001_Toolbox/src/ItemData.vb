@@ -115,9 +115,10 @@ Public Class ItemData
             i += Len("[Help]") + 1
         End If
 
-        l = InStr(i, s, ControlChars.NewLine & "[")
+        ' InStr is 1-based, so the CR LF before the next section starts at index l - 1.
+        l = InStr(i, s, ControlChars.NewLine & "[") - 1
         ' With no later section the help runs to the end of the text.
-        If l = 0 Then l = Len(s)
+        If l = -1 Then l = Len(s)
 
         _help = s.Substring(i, l - i) & ControlChars.NewLine
 

@@ -83,7 +83,9 @@ Public Class RichState
                 frmTB.MH.Report = Chr(10) & "(3) " & p3 & Chr(10)
                 .Text = t & B & p3
             End If
-            _source.Select(t.Length, B.Length)
+            ' A block moved later lies where its own length before t ends.
+            _source.Select(If(where > _start, t.Length - _length, t.Length), B.Length)
+            Store()
             Restore()
             _dellength = 0
         End With

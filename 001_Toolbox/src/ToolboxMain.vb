@@ -214,18 +214,18 @@ Module ToolboxMain
         path = My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\http\shell\open\command", Nothing, Nothing)
         If path Is Nothing Then Return ""
 
-        ' InStr is 1-based, so Substring(i) drops everything up to and including the first quote.
-        ' For "C:\App\b.exe" "%1" this leaves C:\App\b.exe" "%1".
+        ' A leading quote is dropped. For "C:\App\b.exe" "%1" this leaves C:\App\b.exe" "%1".
         i = InStr(path, quote)
-        If i > 0 Then
+        If i = 1 Then
             path = path.Substring(i)
         End If
 
-        ' The next quote now closes the program path. In the example it is at position 13, so
-        ' Substring(0, 12) gives C:\App\b.exe. A value with no quotes is returned whole.
+        ' The next quote now closes the program path or opens its first argument. In the example
+        ' it is at position 13, so Substring(0, 12) gives C:\App\b.exe; for C:\App\b.exe "%1" the
+        ' space before the argument is trimmed. A value with no quotes is returned whole.
         i = InStr(path, quote)
         If i > 0 Then
-            path = path.Substring(0, i - 1)
+            path = path.Substring(0, i - 1).Trim
         End If
 
         Return path

@@ -33,6 +33,7 @@ Public Class frmPad
                 End If
                 e.Cancel = True
                 Me.ParentForm.Visible = False
+                Return
             End If
             ' Yes saves and lets the closure go on. Cancel keeps the form open.
             If .Ask And .Changed Then
@@ -79,7 +80,7 @@ Public Class frmPad
     End Sub
 
     Private Sub rtxArgs_DragLeave(ByVal sender As Object, _
-    ByVal e As System.Windows.Forms.DragEventArgs) Handles rtxBox.DragLeave
+    ByVal e As System.EventArgs) Handles rtxBox.DragLeave
         frmTB.MH.DragLeave()
     End Sub
 

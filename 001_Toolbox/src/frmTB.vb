@@ -12,7 +12,7 @@ Public Class frmTB
         For Each f As String In FindFiles(folder)
             lstTools.Items.Add(New ItemData(folder & f, f))
         Next f
-        ' ErrorReporting needs the frame's first child, the Scratchpad, made when the frame loads.
+        ' ErrorReporting reports to the frame's first child, the Scratchpad, made when the frame loads.
         PadMdiFrame.Show()
         ER = New ErrorReporting
     End Sub

@@ -106,6 +106,9 @@ Public Class MainWindowTests
         Assert.Equal(DragDropEffects.Copy, e.Effect)
         Assert.Equal({"/x/a b.txt", ""}, Tb.rtxArgs.Lines)
         Assert.Contains("Toolbox DragEnter", Toolbox.My.MyProject.Forms.frmLog.rtx.Text)
+
+        Raise(Scratchpad.rtxBox, "OnDragLeave", EventArgs.Empty)
+        Assert.EndsWith("DragLeave", Toolbox.My.MyProject.Forms.frmLog.rtx.Text)
     End Sub
 
     <Fact>

@@ -63,6 +63,15 @@ Public Class PadFrameTests
     End Sub
 
     <Fact>
+    Public Sub ErrorsReportedBeforeAnyPadIsOpen_ShowInAPadOfTheirOwn()
+        Dim er As New ErrorReporting
+        er.Display(Nothing, "lost")
+        Dim pad As frmPad = Application.OpenForms.OfType(Of frmPad).Single()
+        Assert.Contains("lost", pad.rtxBox.Text)
+        pad.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ClosingAChangedPad_CancelKeepsIt_YesSavesIt()
         Frame.Show()
         Dim pad As frmPad = Open("c.txt", "old")
