@@ -79,7 +79,7 @@ Public Class frmPad
         frmTB.MH.DragEnter(s, e)
     End Sub
 
-    Private Sub rtxArgs_DragLeave(ByVal sender As Object, _
+    Private Sub rtxBox_DragLeave(ByVal sender As Object, _
     ByVal e As System.EventArgs) Handles rtxBox.DragLeave
         frmTB.MH.DragLeave()
     End Sub
