@@ -60,13 +60,13 @@ Public Class RichState
             ' Inserting before removing keeps the original offsets valid: "abcdef" with "bc"
             ' selected and where 5 gives "abcdebcf", then "adebcf".
             If where > _start Then
-                frmTB.MH.Report = Chr(10) & "later " & .Text
+                frmTB.MH.Report = ControlChars.Lf & "later " & .Text
                 ' move B later in text
                 t = .Text.Substring(0, where)
                 p3 = .Text.Substring(where)
-                frmTB.MH.Report = Chr(10) & "(1) " & t
-                frmTB.MH.Report = Chr(10) & "(2) " & B
-                frmTB.MH.Report = Chr(10) & "(3) " & p3 & Chr(10)
+                frmTB.MH.Report = ControlChars.Lf & "(1) " & t
+                frmTB.MH.Report = ControlChars.Lf & "(2) " & B
+                frmTB.MH.Report = ControlChars.Lf & "(3) " & p3 & ControlChars.Lf
                 .Text = t & B & p3
                 .Text = .Text.Substring(0, _start) & .Text.Substring(_start + _length)
             End If
@@ -75,12 +75,12 @@ Public Class RichState
             If where < _start Then
                 ' move B earlier in text
                 p2 = .Text.Substring(0, _start) & .Text.Substring(_start + _length)
-                frmTB.MH.Report = Chr(10) & "earlier " & p2
+                frmTB.MH.Report = ControlChars.Lf & "earlier " & p2
                 t = p2.Substring(0, where)
                 p3 = p2.Substring(where)
-                frmTB.MH.Report = Chr(10) & "(1) " & t
-                frmTB.MH.Report = Chr(10) & "(2) " & B
-                frmTB.MH.Report = Chr(10) & "(3) " & p3 & Chr(10)
+                frmTB.MH.Report = ControlChars.Lf & "(1) " & t
+                frmTB.MH.Report = ControlChars.Lf & "(2) " & B
+                frmTB.MH.Report = ControlChars.Lf & "(3) " & p3 & ControlChars.Lf
                 .Text = t & B & p3
             End If
             ' A block moved later lies where its own length before t ends.
