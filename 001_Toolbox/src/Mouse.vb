@@ -1,6 +1,6 @@
 Public Class Mouse
-    Private _dropMode As Integer = 0
-    Private _currentDropMode As Integer = 0
+    Private _dropMode As Integer = DragDropEffects.None
+    Private _currentDropMode As Integer = DragDropEffects.None
     Private Const _Margin As Integer = 10 'size of selection margin
     Private _dragging As RichState = Nothing 'will contain the moving text
     Private _items As String = "" 'for source listbox to remove
@@ -52,15 +52,15 @@ Public Class Mouse
         ' No drag from this class is in progress, so the data came from outside and is always
         ' copied.
         If _dragging Is Nothing Then
-            _dropMode = 1
+            _dropMode = DragDropEffects.Copy
         Else
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
-                _dropMode = 1
+                _dropMode = DragDropEffects.Copy
             ElseIf e.Data.GetDataPresent(DataFormats.Text) Then
-                _dropMode = 2
+                _dropMode = DragDropEffects.Move
             Else
                 Report = " None, "
-                _dropMode = 0
+                _dropMode = DragDropEffects.None
             End If
         End If
     End Sub
@@ -72,13 +72,13 @@ Public Class Mouse
     Public Function DragOver()
         Report = _Over
         _currentDropMode = _dropMode
-        ' Only an internal text drag is a move, and Ctrl turns it into a copy. The caller casts 0,
-        ' 1 and 2 to DragDropEffects None, Copy and Move.
-        If (_dropMode = 2) Then
+        ' Only an internal text drag is a move, and Ctrl turns it into a copy. The caller casts the
+        ' mode back to DragDropEffects.
+        If (_dropMode = DragDropEffects.Move) Then
             If (Control.ModifierKeys And Keys.Control) = Keys.Control Then
-                _currentDropMode = 1
+                _currentDropMode = DragDropEffects.Copy
             Else
-                _currentDropMode = 2
+                _currentDropMode = DragDropEffects.Move
             End If
         End If
         Return _currentDropMode
@@ -86,7 +86,7 @@ Public Class Mouse
 
     Public Sub DragDrop(ByRef rtx As RichTextBox, ByRef e As DragEventArgs)
         Report = ControlChars.Lf & "Drop, "
-        If _currentDropMode = 2 AndAlso _dragging IsNot Nothing Then
+        If _currentDropMode = DragDropEffects.Move AndAlso _dragging IsNot Nothing Then
             ' A move inside the same box goes to InplaceMove and skips the splice below.
             If Object.ReferenceEquals(rtx, _dragging.Source) Then
                 _dragging.InplaceMove(rtx.SelectionStart)
@@ -102,7 +102,7 @@ Public Class Mouse
             .Text = sfirst & sdata & slast
             .Select(sfirst.Length, sdata.Length)
             With Me
-                .Report = If(_currentDropMode = 1, " Copy", " Move")
+                .Report = If(_currentDropMode = DragDropEffects.Copy, " Copy", " Move")
             End With
         End With
     End Sub
