@@ -101,9 +101,7 @@ Public Class Mouse
             slast = .Text.Substring(sfirst.Length + .SelectionLength)
             .Text = sfirst & sdata & slast
             .Select(sfirst.Length, sdata.Length)
-            With Me
-                .Report = If(_currentDropMode = DragDropEffects.Copy, " Copy", " Move")
-            End With
+            Report = If(_currentDropMode = DragDropEffects.Copy, " Copy", " Move")
         End With
     End Sub
 
