@@ -140,7 +140,7 @@ Public Class frmPad
             .Changed = True
             ' The setter ignores True for scratch pads, so re-reading Changed keeps their title
             ' unmarked.
-            If CType(.Changed, Boolean) = True Then Me.Text = "*" & _
+            If .Changed Then Me.Text = "*" & _
             .Name & "*"
         End With
         ScrollBars(CType(sender, RichTextBox))
