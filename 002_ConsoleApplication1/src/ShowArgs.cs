@@ -13,7 +13,7 @@ namespace ConsoleApplication1 {
             Console.WriteLine(My.MyProject.Computer.FileSystem.CurrentDirectory);
             Console.WriteLine("Command line arguments:");
             foreach (string arg in My.MyProject.Application.CommandLineArgs) {
-                count = checked(count + 1);
+                count++;
                 // Pads the count with five spaces, then keeps the last five characters, so numbers
                 // right-align in a five-wide column; for example, 3 becomes "    3".
                 Console.WriteLine(Strings.Right("     " + count.ToString(), 5) + ". " + arg);
