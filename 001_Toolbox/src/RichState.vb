@@ -86,7 +86,6 @@ Public Class RichState
             ' A block moved later lies where its own length before t ends.
             _source.Select(If(where > _start, t.Length - _length, t.Length), B.Length)
             Store()
-            Restore()
             _dellength = 0
         End With
     End Sub
